@@ -36,3 +36,45 @@ Public Module Sandbox
         End Using
     End Function
 End Module
+
+''' <summary>
+''' Answers each modal window (a message box, a file dialog) that opens while the test pumps events,
+''' and keeps their captions. The optional action runs on the window before it is answered.
+''' </summary>
+Public Class Dialogs
+    Implements IDisposable
+
+    Public ReadOnly Captions As New List(Of String)
+    Private ReadOnly reply As DialogResult
+    Private ReadOnly onOpen As Action(Of Form)
+    Private WithEvents poll As New Timer With {.Interval = 50}
+
+    Public Sub New(reply As DialogResult, Optional onOpen As Action(Of Form) = Nothing)
+        Me.reply = reply
+        Me.onOpen = onOpen
+        poll.Start()
+    End Sub
+
+    Private Sub poll_Tick(sender As Object, e As EventArgs) Handles poll.Tick
+        For Each open As Form In Application.OpenForms.Cast(Of Form).ToArray()
+            If open.Modal AndAlso open.Visible Then
+                Captions.Add(open.Text)
+                onOpen?.Invoke(open)
+                open.DialogResult = reply
+            End If
+        Next
+    End Sub
+
+    ''' <summary>Pumps events until done holds, for ten seconds at the most.</summary>
+    Public Shared Sub WaitFor(done As Func(Of Boolean))
+        Dim until As DateTime = DateTime.Now.AddSeconds(10)
+        Do Until done() OrElse DateTime.Now > until
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        poll.Dispose()
+    End Sub
+End Class
