@@ -39,7 +39,7 @@ End Module
 
 ''' <summary>
 ''' Answers each modal window (a message box, a file dialog) that opens while the test pumps events,
-''' and keeps their captions. The optional action runs on the window before it is answered.
+''' and keeps their captions. The optional action answers it in place of the reply.
 ''' </summary>
 Public Class Dialogs
     Implements IDisposable
@@ -49,7 +49,7 @@ Public Class Dialogs
     Private ReadOnly onOpen As Action(Of Form)
     Private WithEvents poll As New Timer With {.Interval = 50}
 
-    Public Sub New(reply As DialogResult, Optional onOpen As Action(Of Form) = Nothing)
+    Public Sub New(Optional reply As DialogResult = DialogResult.OK, Optional onOpen As Action(Of Form) = Nothing)
         Me.reply = reply
         Me.onOpen = onOpen
         poll.Start()
@@ -59,8 +59,7 @@ Public Class Dialogs
         For Each open As Form In Application.OpenForms.Cast(Of Form).ToArray()
             If open.Modal AndAlso open.Visible Then
                 Captions.Add(open.Text)
-                onOpen?.Invoke(open)
-                open.DialogResult = reply
+                If onOpen Is Nothing Then open.DialogResult = reply Else onOpen(open)
             End If
         Next
     End Sub

@@ -24,6 +24,7 @@ Partial Public Class frmMain
     Friend WithEvents cbListViewCombo As System.Windows.Forms.ComboBox
     Friend WithEvents btnAdd As System.Windows.Forms.Button
     Friend WithEvents btnRemove As System.Windows.Forms.Button
+    Friend WithEvents btnOptions As System.Windows.Forms.Button
     Friend WithEvents dialogWallPapers As System.Windows.Forms.OpenFileDialog
     Friend WithEvents NotifyIconWallpaper As System.Windows.Forms.NotifyIcon
     Friend WithEvents ContextMenuWallpaper As System.Windows.Forms.ContextMenu
@@ -50,6 +51,7 @@ Partial Public Class frmMain
         Me.GroupBox1 = New System.Windows.Forms.GroupBox
         Me.btnRemove = New System.Windows.Forms.Button
         Me.btnAdd = New System.Windows.Forms.Button
+        Me.btnOptions = New System.Windows.Forms.Button
         Me.cbListViewCombo = New System.Windows.Forms.ComboBox
         Me.lvWallPapers = New MyListView
         Me.GroupBox2.SuspendLayout()
@@ -147,6 +149,7 @@ Partial Public Class frmMain
         Me.GroupBox1.Controls.Add(Me.lvWallPapers)
         Me.GroupBox1.Controls.Add(Me.cbListViewCombo)
         Me.GroupBox1.Controls.Add(Me.btnAdd)
+        Me.GroupBox1.Controls.Add(Me.btnOptions)
         Me.GroupBox1.Controls.Add(Me.btnRemove)
         Me.GroupBox1.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.GroupBox1.ForeColor = System.Drawing.Color.White
@@ -175,6 +178,16 @@ Partial Public Class frmMain
         Me.btnAdd.Size = New System.Drawing.Size(156, 31)
         Me.btnAdd.TabIndex = 9
         Me.btnAdd.Text = "Add an Image  "
+        '
+        'btnOptions
+        '
+        Me.btnOptions.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.btnOptions.Font = New System.Drawing.Font("Microsoft Sans Serif", 14.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.btnOptions.Location = New System.Drawing.Point(198, 248)
+        Me.btnOptions.Name = "btnOptions"
+        Me.btnOptions.Size = New System.Drawing.Size(156, 31)
+        Me.btnOptions.TabIndex = 15
+        Me.btnOptions.Text = "Options"
         '
         'cbListViewCombo
         '

@@ -125,6 +125,16 @@ Partial Public Class frmMain
 
     End Sub
 
+    ''' <summary>
+    ''' Returns the path with a directory separator at its end, added only where it is missing.
+    ''' </summary>
+    Private Function AddBackSlash(ByVal path As String) As String
+        If path.EndsWith(System.IO.Path.DirectorySeparatorChar) Then
+            Return path
+        End If
+        Return path & System.IO.Path.DirectorySeparatorChar
+    End Function
+
 #End Region
 
 #Region " Event "
@@ -361,9 +371,48 @@ Partial Public Class frmMain
         End Try
     End Sub
 
+    Private Sub SaveOptions()
+        Dim fs As FileStream
+        Dim bw As BinaryWriter
+
+        fs = New FileStream(AddBackSlash(Application.StartupPath) & "Options.dat", FileMode.Create, FileAccess.Write)
+        bw = New BinaryWriter(fs)
+        Try
+            bw.Write(CInt(MyOptions.WallpaperSet))
+
+            bw.Flush()
+            bw.Close()
+            fs.Close()
+        Catch ex As Exception
+            MessageBox.Show("Failed to save your settings.", "Wallpaper Manager", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+    End Sub
+
+    Private Sub GetOptions()
+        ' With no options file the wallpaper never changes by itself.
+        MyOptions.WallpaperSet = WallpaperChange.Never
+        Try
+            If File.Exists(AddBackSlash(Application.StartupPath) & "Options.dat") = True Then
+                Dim fs As New FileStream(AddBackSlash(Application.StartupPath) & "Options.dat", FileMode.Open, FileAccess.Read)
+                Dim br As New BinaryReader(fs)
+                MyOptions.WallpaperSet = CType(br.ReadInt32, WallpaperChange)
+
+                br.Close()
+                fs.Close()
+            End If
+        Catch ex As Exception
+        End Try
+
+        ' The daily timer counts from today, and runs only while the option is Everyday.
+        dtDailyCheckTime = Now.Date
+        If MyOptions.WallpaperSet = WallpaperChange.Everyday Then
+            tmrDailyCheck.Start()
+        End If
+    End Sub
+
 #End Region
 
-    Private Sub btnOptions_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnOptions_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOptions.Click
         Dim frm As New frmOptions
         frm.ShowDialog()
 
