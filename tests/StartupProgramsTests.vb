@@ -45,6 +45,16 @@ Public Class StartupProgramsTests
         Assert.Equal({"Old=false", "Script=false", "Tool=true", "Tray=true"}, Listed())
         Assert.True(form.btnDisable.Enabled)
         Assert.True(form.btnRestore.Enabled)
+
+        ' With both keys empty the list is empty and there is nothing to disable or restore.
+        Using empty As New Form1()
+            SetKey(Registry.CurrentUser, RunKey)
+            SetKey(Registry.LocalMachine, RunKey)
+            empty.Show()
+            Assert.Equal(0, empty.dgv1.Rows.Count)
+            Assert.False(empty.btnDisable.Enabled)
+            Assert.False(empty.btnRestore.Enabled)
+        End Using
     End Sub
 
     <Fact>
@@ -98,5 +108,10 @@ Public Class StartupProgramsTests
         Assert.Equal("rundll32 tray.dll,Start", GetKey(Registry.LocalMachine, RunKey, "Tray"))
         Assert.Null(GetKey(Registry.CurrentUser, RunKey, "Tray"))
         Assert.True(form.btnRestore.Enabled)
+        ' A click on the column's header comes with row -1 (on Windows; Mono raises none) and
+        ' changes nothing.
+        GetType(Form1).GetMethod("dgv1_CellContentClick", BindingFlags.NonPublic Or BindingFlags.Instance) _
+            .Invoke(form, {form.dgv1, New DataGridViewCellEventArgs(1, -1)})
+        Assert.Equal("rem C:\tool.exe", GetKey(Registry.CurrentUser, RunKey, "Tool"))
     End Sub
 End Class

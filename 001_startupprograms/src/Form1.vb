@@ -47,7 +47,7 @@ Public Class Form1
     End Sub
     'track checkbox selection per row
     Private Sub dgv1_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgv1.CellContentClick
-        If e.ColumnIndex = 1 Then
+        If e.ColumnIndex = 1 And e.RowIndex >= 0 Then
             Dim path As String 'path is the program name from the registry
             path = dgv1.Rows(e.RowIndex).Cells(0).Value.ToString
             ' CellContentClick fires before the edit is committed, so EditedFormattedValue holds
@@ -207,7 +207,7 @@ Public Class Form1
         Dim writer As New System.Xml.Serialization.XmlSerializer(GetType(List(Of StartupPrograms)))
         ' The list goes through SP.xml in the working directory, which is overwritten each load.
         ' ReadXml then builds a table whose path and active columns hold the strings that Column2
-        ' compares against "true" and "false".
+        ' compares against "true" and "false"; an empty list gives no table, and the grid stays empty.
         Dim file As New System.IO.FileStream("SP.xml", IO.FileMode.Create)
         writer.Serialize(file, SP)
         file.Close()
@@ -219,7 +219,7 @@ Public Class Form1
         ' Only the designer columns are shown, matched to the "path" and "active" fields by
         ' DataPropertyName.
         dgv1.AutoGenerateColumns = False
-        dgv1.DataSource = ds.Tables(0)
+        If ds.Tables.Count > 0 Then dgv1.DataSource = ds.Tables(0)
         dgv1.Update()
     End Sub
 
