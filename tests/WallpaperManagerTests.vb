@@ -17,6 +17,9 @@ Public Class WallpaperManagerTests
         ForgetSaved()
         form = New frmMain()
         form.Show()
+        ' Mono's file dialog makes thumbnails of the pictures where it opens, and a close meanwhile
+        ' can deadlock it, so it opens in an empty folder.
+        form.dialogWallPapers.InitialDirectory = Directory.CreateDirectory(Path.Combine(folder, "empty")).FullName
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
