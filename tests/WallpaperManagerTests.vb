@@ -117,6 +117,11 @@ Public Class WallpaperManagerTests
         Assert.Equal("1", GetKey(Microsoft.Win32.Registry.CurrentUser, DesktopKey, "TileWallpaper"))
         Assert.Equal("0", GetKey(Microsoft.Win32.Registry.CurrentUser, DesktopKey, "WallpaperStyle"))
         Assert.Equal({"False", "True"}, form.lvWallPapers.Items.Cast(Of ListViewItem).Select(Function(item) item.SubItems(3).Text))
+
+        ' Set with no row selected keeps the current wallpaper's mark.
+        form.lvWallPapers.SelectedItems.Clear()
+        form.btnSet.PerformClick()
+        Assert.Equal({"False", "True"}, form.lvWallPapers.Items.Cast(Of ListViewItem).Select(Function(item) item.SubItems(3).Text))
     End Sub
 
     <Fact>
@@ -154,7 +159,8 @@ Public Class WallpaperManagerTests
         Choose(everyday:=True)
         Assert.True(CType(Field("tmrDailyCheck").GetValue(form), Timer).Enabled)
 
-        Field("dtDailyCheckTime").SetValue(form, Now.Date.AddDays(-1))
+        ' Two days on, as after the computer slept, the change still comes.
+        Field("dtDailyCheckTime").SetValue(form, Now.Date.AddDays(-2))
         Dialogs.WaitFor(Function() Wallpaper() IsNot Nothing)
         Assert.Equal(sea, Wallpaper())
         Assert.Equal("True", form.lvWallPapers.Items(0).SubItems(3).Text)

@@ -26,6 +26,7 @@ Public Class Registry
         If Not _Reg Is Nothing Then
             ' Passing False means a missing value raises no error.
             _Reg.DeleteValue(strValue, False)
+            _Reg.Close()
         End If
     End Function
 End Class
@@ -121,6 +122,7 @@ Public Class Wallpaper
                     Me._PictureBmp = System.IO.Path.ChangeExtension(PicturePath, "bmp")
                     ' save for kicks ;-)
                     Me._imgPicture.Save(Me._PictureBmp, System.Drawing.Imaging.ImageFormat.Bmp)
+                    Me._imgPicture.Dispose()
                 End If
 
                 ' change wallpaper

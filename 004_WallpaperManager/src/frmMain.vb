@@ -155,7 +155,7 @@ Partial Public Class frmMain
 
         File = New FileInfo(dialogWallPapers.FileName)
         If IconExtArray.IndexOf(File.Extension) < 0 Then
-            IconExtArray.Add(File.Extension)
+            IconIndex = IconExtArray.Add(File.Extension)
         Else
             IconIndex = IconExtArray.IndexOf(File.Extension)
         End If
@@ -197,11 +197,11 @@ Partial Public Class frmMain
         Dim indexSelection As Integer
 
         Try
-            ' If nothing is selected the loop ends with index equal to Count, so Items(index)
-            ' throws below. The empty Catch then swallows it.
+            ' If nothing is selected the loop ends with index equal to Count, and nothing changes.
             For index = 0 To lvWallPapers.Items.Count - 1
                 If lvWallPapers.Items(index).Selected Then Exit For
             Next
+            If index = lvWallPapers.Items.Count Then Exit Sub
 
             ' Clearing every marker before marking the chosen item keeps at most one item marked
             ' "True".
@@ -289,8 +289,11 @@ Partial Public Class frmMain
             ' before it is shown again.
             cbListViewCombo.Text = lvItem.SubItems(1).Text
             PictureBox2.Visible = False
-            ' Image.FromFile keeps the picture file open while the image is in use.
+            ' Image.FromFile keeps the picture file open while the image is in use, so the last
+            ' preview is disposed once the new one is shown.
+            Dim lastPreview As Image = picPreview.Image
             picPreview.Image = Image.FromFile(lvItem.SubItems(2).Text)
+            If Not lastPreview Is Nothing Then lastPreview.Dispose()
             cbListViewCombo.Visible = True
             cbListViewCombo.BringToFront()
             cbListViewCombo.Focus()
@@ -323,18 +326,19 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub GetList()
+        Dim fs As FileStream = Nothing
         Try
             If File.Exists(AddBackSlash(Application.StartupPath) & "Wallpapers.dat") = False Then Exit Sub
 
-            Dim fs As New FileStream(AddBackSlash(Application.StartupPath) & "Wallpapers.dat", FileMode.Open, FileAccess.Read)
+            fs = New FileStream(AddBackSlash(Application.StartupPath) & "Wallpapers.dat", FileMode.Open, FileAccess.Read)
             Dim br As BinaryReader
             Dim itemX As ListViewItem
             Dim path, show, values, style As String
             Dim wpFile As FileInfo
             br = New BinaryReader(fs)
             br.BaseStream.Seek(0, SeekOrigin.Begin)
-            ' Reading stops at end of stream. A partly written record would throw, and the empty
-            ' Catch ends loading with the items read so far.
+            ' Reading stops at end of stream. A partly written record would throw, and the Catch
+            ' closes the file and ends loading with the items read so far.
             While br.PeekChar <> -1
                 ' The four reads must stay in the same order as the four writes in SaveList: item
                 ' text, style, path, marker. The item text is rebuilt from the file name, so the
@@ -350,7 +354,7 @@ Partial Public Class frmMain
                     wpFile = New FileInfo(path)
 
                     If IconExtArray.IndexOf(wpFile.Extension) < 0 Then
-                        IconExtArray.Add(wpFile.Extension)
+                        IconIndex = IconExtArray.Add(wpFile.Extension)
                     Else
                         IconIndex = IconExtArray.IndexOf(wpFile.Extension)
                     End If
@@ -368,6 +372,7 @@ Partial Public Class frmMain
             br.Close()
             fs.Close()
         Catch ex As Exception
+            If Not fs Is Nothing Then fs.Close()
         End Try
     End Sub
 
@@ -442,7 +447,7 @@ Partial Public Class frmMain
         dtTime = dtDailyCheckTime
 
         'Is it time to flip the wallpaper ?
-        If DateTime.Compare(dtTime.AddDays(1), Now.Date) = 0 Then
+        If DateTime.Compare(dtTime.AddDays(1), Now.Date) <= 0 Then
             'yes
             dtDailyCheckTime = Now.Date 'Reset it for next day.
 
