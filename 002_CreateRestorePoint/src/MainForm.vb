@@ -35,6 +35,7 @@ Friend Class MainForm
     ' point. Button2 stays disabled until Timer2_Tick finishes.
     If ProgressBar1.Value = 100 Then
       ProgressBar1.Value = 0
+      Me.Cursor = Cursors.Default
     Else
       ProgressBar1.Value = 50
       Button2.Enabled = False
@@ -50,7 +51,7 @@ Friend Class MainForm
   Private Sub MainForm_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 
     'Set up the form'
-    buttonCreateRestore.Enabled = True
+    buttonCreateRestore.Enabled = False
 
     ' The item order must match the cases in ReturnRestoreType.
     comboBoxRestoreType.Items.Add("Program Install")
@@ -144,7 +145,7 @@ Friend Class MainForm
                 Me.Cursor = Cursors.Default
                 Button2.Enabled = True
 
-                MsgBox(" Ultimate Tool 2010 Professinal Edition Has Created a Restore Point " & comboBoxRestoreType.SelectedText, _
+                MsgBox(" Ultimate Tool 2010 Professinal Edition Has Created a Restore Point " & comboBoxRestoreType.Text, _
                MsgBoxStyle.Information, "Restore Point Created")
             Else
                 ' EndRestore is called on both outcomes.
@@ -154,7 +155,7 @@ Friend Class MainForm
                 buttonCreateRestore.Enabled = True
                 Me.Cursor = Cursors.Default
                 Button2.Enabled = True
-                MsgBox(e.ToString)
+                MsgBox(labelStatus.Text)
             End If
         End If
 

@@ -39,10 +39,15 @@ Public Class RestorePoint
   ''' <summary>The sequence number of the restore point that StartRestore began, for EndRestore.</summary>
   Private sequenceNumber As Long
 
-  ''' <summary>Whether this operating system has System Restore: Windows XP (5.1) or later.</summary>
+  ''' <summary>Whether this system has System Restore: srclient.dll and its SRSetRestorePointA load.</summary>
   Public ReadOnly Property RestoreAvailable() As Boolean
     Get
-      Return Environment.OSVersion.Platform = PlatformID.Win32NT AndAlso Environment.OSVersion.Version >= New Version(5, 1)
+      Try
+        Marshal.Prelink(GetType(RestorePoint).GetMethod("SRSetRestorePointA", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static))
+        Return True
+      Catch ex As Exception
+        Return False
+      End Try
     End Get
   End Property
 
