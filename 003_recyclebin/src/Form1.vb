@@ -17,8 +17,8 @@ Public Class Form1
     Private Const SHERB_NOSOUND As Long = &H4
 
     Private Structure ULARGE_INTEGER
-        Dim LowPart As Int32
-        Dim HighPart As Int32
+        Dim LowPart As UInt32
+        Dim HighPart As UInt32
     End Structure
 
     Private Structure SHQUERYRBINFO
@@ -62,14 +62,14 @@ Public Class Form1
 
             ret.numberOFitems = queryInfo.i64NumItems.LowPart
 
-            ' Only the low 32 bits of the size are used. Example: 3,145,728 bytes gives "3 mb";
-            ' 2,048 gives "2 kb".
-            If queryInfo.i64Size.LowPart >= 1024 * 1024 Then
-                ret.itemsSize = Format(queryInfo.i64Size.LowPart / (1024 * 1024), "###,###,###") & " mb"
-            ElseIf queryInfo.i64Size.LowPart >= 1024 Then
-                ret.itemsSize = Format(queryInfo.i64Size.LowPart / (1024), "###,###,###") & " kb"
+            ' The size joins both halves. Example: 3,145,728 bytes gives "3 mb"; 2,048 gives "2 kb".
+            Dim size As ULong = CULng(queryInfo.i64Size.HighPart) << 32 Or queryInfo.i64Size.LowPart
+            If size >= 1024 * 1024 Then
+                ret.itemsSize = Format(size / (1024 * 1024), "###,###,###") & " mb"
+            ElseIf size >= 1024 Then
+                ret.itemsSize = Format(size / (1024), "###,###,###") & " kb"
             Else
-                ret.itemsSize = queryInfo.i64Size.LowPart & " bytes"
+                ret.itemsSize = size & " bytes"
             End If
             Return ret
         Catch ex As Exception
