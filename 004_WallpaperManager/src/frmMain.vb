@@ -333,7 +333,7 @@ Partial Public Class frmMain
             fs = New FileStream(AddBackSlash(Application.StartupPath) & "Wallpapers.dat", FileMode.Open, FileAccess.Read)
             Dim br As BinaryReader
             Dim itemX As ListViewItem
-            Dim path, show, values, style As String
+            Dim path, style, marker, itemText As String
             Dim wpFile As FileInfo
             br = New BinaryReader(fs)
             br.BaseStream.Seek(0, SeekOrigin.Begin)
@@ -343,10 +343,10 @@ Partial Public Class frmMain
                 ' The four reads must stay in the same order as the four writes in SaveList: item
                 ' text, style, path, marker. The item text is rebuilt from the file name, so the
                 ' first value goes unused.
+                itemText = br.ReadString
                 style = br.ReadString
-                show = br.ReadString
                 path = br.ReadString
-                values = br.ReadString
+                marker = br.ReadString
 
                 ' Entries whose file no longer exists are dropped silently, so the next SaveList
                 ' removes them from the file for good.
@@ -360,9 +360,9 @@ Partial Public Class frmMain
                     End If
 
                     itemX = New ListViewItem(wpFile.Name, IconIndex)
-                    itemX.SubItems.Add(show)
+                    itemX.SubItems.Add(style)
                     itemX.SubItems.Add(path)
-                    itemX.SubItems.Add(values)
+                    itemX.SubItems.Add(marker)
 
                     lvWallPapers.Items.Add(itemX)
                     wpFile = Nothing
