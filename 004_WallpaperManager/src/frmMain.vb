@@ -81,8 +81,6 @@ Partial Public Class frmMain
 
         GetList()
         GetOptions()
-
-        Dim argsv() As String = Environment.GetCommandLineArgs
     End Sub
 
     ''' <summary>
@@ -442,12 +440,8 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub myTimerDailyCheckTick(ByVal myObject As Object, ByVal myEventArgs As EventArgs)
-        Dim dtTime As DateTime
-
-        dtTime = dtDailyCheckTime
-
         'Is it time to flip the wallpaper ?
-        If DateTime.Compare(dtTime.AddDays(1), Now.Date) <= 0 Then
+        If DateTime.Compare(dtDailyCheckTime.AddDays(1), Now.Date) <= 0 Then
             'yes
             dtDailyCheckTime = Now.Date 'Reset it for next day.
 
