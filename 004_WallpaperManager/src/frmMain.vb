@@ -237,11 +237,11 @@ Partial Public Class frmMain
 
     Private Sub cbListViewCombo_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles cbListViewCombo.KeyPress
         Select Case e.KeyChar
-            Case ChrW(27)   'Esc
+            Case ChrW(Keys.Escape)
                 'Restore as it was
                 cbListViewCombo.Text = lvItem.SubItems(1).Text
                 cbListViewCombo.Visible = False
-            Case ChrW(13)
+            Case ChrW(Keys.Enter)
                 'Leave comboBox mark the value in lvWallPapers()
                 cbListViewCombo.Visible = False
         End Select
