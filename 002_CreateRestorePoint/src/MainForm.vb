@@ -29,7 +29,7 @@ Friend Class MainForm
 #Region " Event Handlers "
 
 
-  Private Sub buttonSetRestore_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles buttonCreateRestore.Click
+  Private Sub buttonCreateRestore_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles buttonCreateRestore.Click
     Me.Cursor = Cursors.WaitCursor
     ' When the bar is full, a click only resets it to 0, and the next click starts a new restore
     ' point. Button2 stays disabled until Timer2_Tick finishes.
